@@ -7,7 +7,7 @@ set -e
 root=$(cd "$(dirname "$0")" && pwd)
 dotnet build -nologo -v q "$root/tests/tests.vbproj"
 run="$root/.run"
-mkdir -p "$run/c:/xml" "$run/mail"
+mkdir -p "$run/c:/xml" "$run"/mail/{tmp,new,cur}
 cp "$root"/src/xml/*_dict.xml "$run/c:/xml/"
 ln -sfn 'c:/xml' "$run/c:\\xml\\"
 export MONO_IOMAP=all ODBCSYSINI="$root/stubs" ODBCINI="$root/stubs/odbc.ini" MAILDIR="$run/mail"

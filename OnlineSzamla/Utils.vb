@@ -192,6 +192,8 @@ Public Class Utils
     Public Shared Function XsdXmlSchemaValidate(ByVal xmlFile As String, ByVal xsdFile As String) As String
         Dim errors As New List(Of String)
         Dim rs As New XmlReaderSettings With {.ValidationType = ValidationType.Schema, .Schemas = LoadSchema(xsdFile)}
+        ' An element the schema does not declare is only a warning, and it makes the file invalid too.
+        rs.ValidationFlags = rs.ValidationFlags Or XmlSchemaValidationFlags.ReportValidationWarnings
         AddHandler rs.ValidationEventHandler, Sub(s, e) errors.Add(String.Format("{0}. sor: {1}", e.Exception.LineNumber, e.Message))
         Try
             Using r As XmlReader = XmlReader.Create(xmlFile, rs)

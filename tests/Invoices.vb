@@ -14,7 +14,8 @@ Module Invoices
     Public Function InvoiceFile(ByVal number As String, ByVal net As Decimal, Optional ByVal original As String = Nothing,
                                 Optional ByVal supplier As String = "12345678", Optional ByVal customer As String = "87654321",
                                 Optional ByVal issued As String = "2020-01-10", Optional ByVal delivered As String = "2020-01-15",
-                                Optional ByVal dir As String = Nothing) As String
+                                Optional ByVal dir As String = Nothing, Optional ByVal payment As String = "TRANSFER",
+                                Optional ByVal currency As String = "HUF") As String
         Dim reference As String = If(original Is Nothing, "", "<invoiceReference><originalInvoiceNumber>" & original &
             "</originalInvoiceNumber><modifyWithoutMaster>false</modifyWithoutMaster><modificationIndex>1</modificationIndex></invoiceReference>")
         Dim address As String = "<simpleAddress><countryCode>HU</countryCode><postalCode>1111</postalCode><city>Budapest</city><additionalAddressDetail>Fő utca 1.</additionalAddressDetail></simpleAddress>"
@@ -23,11 +24,11 @@ Module Invoices
             "<invoiceMain><invoice>{2}<invoiceHead><supplierInfo><supplierTaxNumber><taxpayerId>{3}</taxpayerId></supplierTaxNumber>" &
             "<supplierName>Eladó</supplierName><supplierAddress>{7}</supplierAddress></supplierInfo><customerInfo><customerTaxNumber><taxpayerId>{4}</taxpayerId></customerTaxNumber>" &
             "<customerName>Vevő</customerName></customerInfo><invoiceDetail><invoiceCategory>NORMAL</invoiceCategory><invoiceDeliveryDate>{6}</invoiceDeliveryDate>" &
-            "<currencyCode>HUF</currencyCode><exchangeRate>1</exchangeRate><paymentMethod>TRANSFER</paymentMethod><invoiceAppearance>PAPER</invoiceAppearance>" &
+            "<currencyCode>{9}</currencyCode><exchangeRate>1</exchangeRate><paymentMethod>{10}</paymentMethod><invoiceAppearance>PAPER</invoiceAppearance>" &
             "</invoiceDetail></invoiceHead><invoiceSummary><summaryByVatRate><vatPercentage>0.27</vatPercentage><vatRateNetAmount>{1}</vatRateNetAmount>" &
             "<vatRateVatAmount>{8}</vatRateVatAmount></summaryByVatRate><invoiceNetAmount>{1}</invoiceNetAmount><invoiceNetAmountHUF>{1}</invoiceNetAmountHUF>" &
             "<invoiceVatAmount>{8}</invoiceVatAmount><invoiceVatAmountHUF>{8}</invoiceVatAmountHUF></invoiceSummary></invoice></invoiceMain></InvoiceData>",
-            number, net, reference, supplier, customer, issued, delivered, address, Math.Round(net * 0.27D))
+            number, net, reference, supplier, customer, issued, delivered, address, Math.Round(net * 0.27D), currency, payment)
         Dim file As String = Path.Combine(If(dir, NewFolder()), number & ".xml")
         IO.File.WriteAllText(file, xml)
         Return file

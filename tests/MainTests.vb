@@ -49,7 +49,7 @@ Public Class MainTests
     <InlineData("TaxNumber", "87654321", "INVALID_SECURITY_USER")>
     Public Sub WrongCredentialsAreRefused(ByVal setting As String, ByVal value As String, ByVal code As String)
         Using m = Ui.OpenMain()
-            Ui.WithSetting(setting, value, Sub() Ui.Click(m, "button3"))
+            Ui.WithSettings(Sub() Ui.Click(m, "button3"), setting & "=" & value)
             Assert.Equal(code, Ui.GridValues(m.DataGridView1)(0))
             Assert.Contains("GeneralErrorResponse", m.RichTextBox2.Text)
         End Using
@@ -58,7 +58,7 @@ Public Class MainTests
     <Fact>
     Public Sub StoppedServiceShowsAnError()
         Using m = Ui.OpenMain()
-            Ui.WithSetting("BaseURL", "http://127.0.0.1:1/invoiceService/v2", Sub() Ui.Click(m, "button3"))
+            Ui.WithSettings(Sub() Ui.Click(m, "button3"), "BaseURL=http://127.0.0.1:1/invoiceService/v2")
             Assert.Equal("WebException", Ui.GridValues(m.DataGridView1)(0))
         End Using
     End Sub

@@ -49,17 +49,22 @@ Module Ui
         Return CType(grid.DataSource, OnlineSzamla.CStringItem()).Select(Function(i) i.Value).ToArray()
     End Function
 
-    ''' <summary>Changes a setting for the action and puts it back after.</summary>
-    Public Sub WithSetting(ByVal name As String, ByVal value As Object, ByVal action As Action)
+    ''' <summary>Changes settings ("Name=value") for the action and puts them back after.</summary>
+    Public Sub WithSettings(ByVal action As Action, ByVal ParamArray pairs As String())
         Dim s As OnlineSzamla.AppSettings = teszt_vb.My.Settings.OnlineSzamlaSettings
-        Dim p As PropertyInfo = s.GetType().GetProperty(name)
-        Dim old As Object = p.GetValue(s)
-        p.SetValue(s, value)
+        Dim saved As String = OnlineSzamla.Utils.ToXml(s)
+        For Each pair As String In pairs
+            Dim p As PropertyInfo = s.GetType().GetProperty(pair.Split("="c)(0))
+            p.SetValue(s, Convert.ChangeType(pair.Substring(pair.IndexOf("="c) + 1), p.PropertyType))
+        Next
         OnlineSzamla.Utils.Initparams()
         Try
             action()
         Finally
-            p.SetValue(s, old)
+            Dim old As OnlineSzamla.AppSettings = OnlineSzamla.Utils.FromXml(Of OnlineSzamla.AppSettings)(saved)
+            For Each p As PropertyInfo In s.GetType().GetProperties().Where(Function(x) x.CanWrite)
+                p.SetValue(s, p.GetValue(old))
+            Next
             OnlineSzamla.Utils.Initparams()
         End Try
     End Sub

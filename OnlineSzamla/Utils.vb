@@ -177,7 +177,7 @@ Public Class Utils
 
     Public Shared ReadOnly Property XSDFilePath As String
         Get
-            Return Path.Combine(Path.GetDirectoryName(GetType(Utils).Assembly.Location), "invoiceData.xsd")
+            Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "invoiceData.xsd")
         End Get
     End Property
 

@@ -97,7 +97,7 @@ Public Class frmGenXMLvb
         ' A DataTable can belong to only one DataSet, so the tables are detached here before they
         ' are added again below.
         ds.Tables.Clear()
-        Dim csorszam As String = "04880/18"
+        Dim csorszam As String = TextBox2.Text.ToString().Trim
 
         Dim sqlStr = String.Empty
 

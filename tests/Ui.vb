@@ -15,12 +15,20 @@ Module Ui
         Return m
     End Function
 
-    ''' <summary>Clicks the button; every message box it opens is read and closed.</summary>
+    ''' <summary>The file that the next file dialog is answered with.</summary>
+    Public FileToPick As String
+
+    ''' <summary>Clicks the button; every message box it opens is read and closed, a file dialog gets FileToPick.</summary>
     Public Sub Click(ByVal form As Form, ByVal button As String)
         Messages.Clear()
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                       If f.GetType().Name = "DialogForm" AndAlso FileToPick IsNot Nothing Then
+                                           Dim controls = f.Controls.Cast(Of Control)()
+                                           controls.OfType(Of ComboBox)().First(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown).Text = FileToPick
+                                           controls.OfType(Of Button)().First(Function(x) x.Text = "Open" OrElse x.Text = "Save").PerformClick()
+                                       End If
                                        If f.GetType().Name = "MessageBoxForm" Then
                                            Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                                            f.Close()

@@ -14,11 +14,9 @@ Public Class Utils
     Friend Shared BaseURL As String = String.Empty
 
     Public Const History As String =
-        "OnlineSzamla könyvtár, NAV Online Számla API 2.0" & vbCrLf &
-        "2.50 (2020.05.31): queryInvoiceChainDigest, queryInvoiceCheck, manageAnnulment; lapozás" & vbCrLf &
-        "2.00: áttérés az API 2.0-ra (queryInvoiceDigest, queryTransactionList, queryTaxpayer)" & vbCrLf &
-        "1.10: e-mail követés, XSD ellenőrzés" & vbCrLf &
-        "1.00: tokenExchange, manageInvoice, queryTransactionStatus, queryInvoiceData"
+        "OnlineSzamla könyvtár 2.50 (2020.05.31), NAV Online Számla API 2.0" & vbCrLf &
+        "Műveletek: tokenExchange, manageInvoice, manageAnnulment, queryTransactionStatus, queryTransactionList," & vbCrLf &
+        "queryInvoiceData, queryInvoiceCheck, queryInvoiceDigest, queryInvoiceChainDigest, queryTaxpayer"
 
     ''' <summary>Applies the loaded settings: service, keys, software data and the user.</summary>
     Public Shared Sub Initparams()

@@ -3,7 +3,6 @@
 ''' the test-tool flag and the mail server. They live in OnlineSzamlaSettings.xml beside the
 ''' program.
 ''' </summary>
-<Serializable>
 Public Class AppSettings
     Public Property BaseURL As String = "https://api-test.onlineszamla.nav.gov.hu/invoiceService/v2"
     Public Property Login As String

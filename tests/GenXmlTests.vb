@@ -25,7 +25,7 @@ Public Class GenXmlTests
                 Assert.Equal({1L, 2L}, Column(f, "DataGridView2", "sorszam"))
                 Assert.Equal({0.27, 0.05}, Column(f, "DataGridView3", "kulcs"))
                 Assert.Equal(If(number = "04880/18", "SZ", "SS"), Column(f, "DataGridView1", "mkod")(0))
-                Assert.Equal("12345678", Column(f, "DataGridView1", "cstaxpayerid")(0))
+                Assert.Equal({"12345678", "2", "42"}, {"cstaxpayerid", "cstaxvatcode", "cstaxcountrycode"}.Select(Function(c) Column(f, "DataGridView1", c)(0)).ToArray())
                 Assert.Equal("HUF", Column(f, "DataGridView1", "currencycode")(0))
             End Using
         Next

@@ -94,9 +94,12 @@ Public Class frmGenXMLvb
 
         adoVFP = New OdbcConnection(foxproConnString)
 
-        ' A DataTable can belong to only one DataSet, so the tables are detached here before they
-        ' are added again below.
+        ' A DataTable can belong to only one DataSet, so the earlier reading's tables are detached
+        ' here, and fresh ones are filled and added below.
         ds.Tables.Clear()
+        dtSzamla = New DataTable()
+        dtTetel = New DataTable()
+        dtAfa = New DataTable()
         Dim csorszam As String = TextBox2.Text.ToString().Trim
 
         Dim sqlStr = String.Empty

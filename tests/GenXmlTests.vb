@@ -2,9 +2,12 @@ Imports OnlineSzamla
 
 ''' <summary>The invoice XML window: reading from each source, generation, saving and the dictionary view.</summary>
 Public Class GenXmlTests
-    Private Shared Function Read(ByVal source As Integer, ByVal number As String) As teszt_vb.frmGenXMLvb
-        Dim f As New teszt_vb.frmGenXMLvb()
-        f.Show()
+    ''' <summary>Reads the invoice in the given window, or in a new one.</summary>
+    Private Shared Function Read(ByVal source As Integer, ByVal number As String, Optional ByVal f As teszt_vb.frmGenXMLvb = Nothing) As teszt_vb.frmGenXMLvb
+        If f Is Nothing Then
+            f = New teszt_vb.frmGenXMLvb()
+            f.Show()
+        End If
         Ui.Ctl(Of ComboBox)(f, "ComboBox1").SelectedIndex = source
         Ui.Ctl(Of TextBox)(f, "TextBox2").Text = number
         Ui.Click(f, "BeolvasButton")
@@ -19,16 +22,21 @@ Public Class GenXmlTests
     <InlineData(0)>
     <InlineData(1)>
     Public Sub DatabaseSourcesFillTheThreeGrids(ByVal source As Integer)
-        For Each number As String In {"04880/18", "04881/18"}
-            Using f = Read(source, number)
+        ' One window: a reading from the other source first, then two invoices in a row; each reading shows its invoice alone.
+        Using f = Read(1 - source, "04881/18")
+            For Each number As String In {"04880/18", "04881/18"}
+                Read(source, number, f)
                 Assert.Equal({number}, Column(f, "DataGridView1", "csorszam"))
                 Assert.Equal({1L, 2L}, Column(f, "DataGridView2", "sorszam"))
                 Assert.Equal({0.27, 0.05}, Column(f, "DataGridView3", "kulcs"))
                 Assert.Equal(If(number = "04880/18", "SZ", "SS"), Column(f, "DataGridView1", "mkod")(0))
                 Assert.Equal({"12345678", "2", "42"}, {"cstaxpayerid", "cstaxvatcode", "cstaxcountrycode"}.Select(Function(c) Column(f, "DataGridView1", c)(0)).ToArray())
                 Assert.Equal("HUF", Column(f, "DataGridView1", "currencycode")(0))
-            End Using
-        Next
+            Next
+            Dim doc As XDocument = Generate(f)
+            Assert.Equal("04881/18", doc.Descendants(XName.Get("invoiceNumber", Ns.DATA)).First().Value)
+            Assert.Equal("04880/18", doc.Descendants(XName.Get("originalInvoiceNumber", Ns.DATA)).Single().Value)
+        End Using
     End Sub
 
     <Theory>
@@ -47,12 +55,16 @@ Public Class GenXmlTests
         End Using
     End Sub
 
+    Private Shared Function Generate(ByVal f As teszt_vb.frmGenXMLvb) As XDocument
+        Assert.Contains("szamla_dict", Ui.Ctl(Of ComboBox)(f, "ComboBox2").Items.Cast(Of String)())
+        Ui.Ctl(Of ComboBox)(f, "ComboBox2").SelectedItem = "szamla_dict"
+        Ui.Click(f, "GeneralButton")
+        Return XDocument.Parse(Ui.Ctl(Of RichTextBox)(f, "RichTextBox2").Text)
+    End Function
+
     Private Shared Function Generate(ByVal source As Integer, ByVal number As String) As XDocument
         Using f = Read(source, number)
-            Assert.Contains("szamla_dict", Ui.Ctl(Of ComboBox)(f, "ComboBox2").Items.Cast(Of String)())
-            Ui.Ctl(Of ComboBox)(f, "ComboBox2").SelectedItem = "szamla_dict"
-            Ui.Click(f, "GeneralButton")
-            Return XDocument.Parse(Ui.Ctl(Of RichTextBox)(f, "RichTextBox2").Text)
+            Return Generate(f)
         End Using
     End Function
 

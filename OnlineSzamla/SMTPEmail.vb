@@ -27,5 +27,7 @@ Public Class SMTPEmail
 
     Public Sub Send()
         smtp.Send(Me)
+        ' The sent mail lets go of its attached files, so the program can write them again.
+        Attachments.Dispose()
     End Sub
 End Class

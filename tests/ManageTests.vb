@@ -74,11 +74,15 @@ Public Class ManageTests
             Ui.Ctl(Of CheckBox)(m, "TrackingCheckBox").Checked = True
             Send(m, Invoices.InvoiceFile(Invoices.NewNumber(), 1000), 0)
             Assert.Equal({"2 csatolmány küldése"}, Ui.Messages)
-            Dim mail As String = File.ReadAllText(Directory.GetFiles(maildir).OrderBy(Function(f) File.GetLastWriteTime(f)).Last())
-            Assert.Equal(before + 1, Directory.GetFiles(maildir).Length)
-            Assert.Contains("request.xml", mail)
-            Assert.Contains("response.xml", mail)
-            Assert.Contains("figyelo@localhost", mail)
+            ' A second tracked query writes the files that the first mail attached.
+            Ui.Click(m, "button2")
+            Assert.Equal({"2 csatolmány küldése"}, Ui.Messages)
+            Assert.Equal(before + 2, Directory.GetFiles(maildir).Length)
+            For Each mail As String In Directory.GetFiles(maildir).OrderBy(Function(f) File.GetLastWriteTime(f)).Skip(before).Select(Function(f) File.ReadAllText(f))
+                Assert.Contains("request.xml", mail)
+                Assert.Contains("response.xml", mail)
+                Assert.Contains("figyelo@localhost", mail)
+            Next
         End Using
     End Sub
 

@@ -14,7 +14,9 @@ for dir in "$run" "$root/tests/bin/Debug/net48"; do
   cp "$root"/src/xml/*_dict.xml "$dir/c:/xml/"
   ln -sfn 'c:/xml' "$dir/c:\\xml\\"
 done
-export MONO_IOMAP=all ODBCSYSINI="$root/stubs" ODBCINI="$root/stubs/odbc.ini" MAILDIR="$run/mail"
+# The driver list of the FoxPro DSN names Debian's FreeTDS ODBC driver where this machine installed it.
+printf '[FreeTDS]\nDescription = FreeTDS ODBC driver\nDriver = %s\n' "$(dpkg -L tdsodbc | grep '/libtdsodbc\.so$')" > "$run/odbcinst.ini"
+export MONO_IOMAP=all ODBCSYSINI="$run" ODBCINI="$root/stubs/odbc.ini" MAILDIR="$run/mail"
 pids=()
 trap 'kill "${pids[@]}" 2>/dev/null' EXIT
 # FreeTDS signs in to the FoxPro DSN with Kerberos (the DSN holds no user): Debian's KDC, realm FOXPRO.

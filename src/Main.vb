@@ -247,7 +247,7 @@ Public Class Main
                 fwStream.Close()
                 InvoiceButton.Enabled = True
             End If
-            Dim idr As InvoiceDataResultType = req.InvoiceData.invoiceDataResult
+            Dim idr As InvoiceDataResultType = req.InvoiceData?.invoiceDataResult
             If Not idr Is Nothing Then
                 Dim itemlist As CStringItem() = New CStringItem() _
             {
@@ -319,10 +319,10 @@ Public Class Main
     Private Sub queryTransactionList()
         Dim req As New SzlaQueryTransactionList
         req.page = IndexNumericUpDown3.Value
-        ' The "s" format plus ".000Z" gives the picked time as is, with zero milliseconds and a Z
-        ' suffix. For example, a pick at 14:30:05 yields "…T14:30:05.000Z".
-        Utils.SetPropertyEx(req, "insDate.dateTimeFrom", TolDateTimePickerQtl.Value.ToString("s") + ".000Z", True)
-        Utils.SetPropertyEx(req, "insDate.dateTimeTo", IgDateTimePickerUtl.Value.ToString("s") + ".000Z", True)
+        ' The picked local time in UTC, in the "s" format plus ".000Z": zero milliseconds and a Z
+        ' suffix. For example, a pick at 14:30:05 in UTC+1 yields "…T13:30:05.000Z".
+        Utils.SetPropertyEx(req, "insDate.dateTimeFrom", TolDateTimePickerQtl.Value.ToUniversalTime().ToString("s") + ".000Z", True)
+        Utils.SetPropertyEx(req, "insDate.dateTimeTo", IgDateTimePickerUtl.Value.ToUniversalTime().ToString("s") + ".000Z", True)
         Dim XmlReq As String
         XmlReq = req.GenXML()
         Dim xd As XDocument = XDocument.Parse(XmlReq)

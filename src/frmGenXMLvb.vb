@@ -60,10 +60,6 @@ Public Class frmGenXMLvb
         idPrm(0) = New SqlParameter("@csorszam", SqlDbType.VarChar)
         idPrm(0).Value = TextBox2.Text.ToString().Trim
         m_id = cm.GetDataIntRetVal(sql, CommandType.Text, idPrm)
-        If m_id = 0 Then
-            m_id = 22
-
-        End If
 
 
         Dim prm(1) As SqlParameter
@@ -228,7 +224,6 @@ Public Class frmGenXMLvb
     Private Sub BeolvasButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BeolvasButton.Click
 
         GeneralButton.Enabled = ComboBox2.Items.Count > 0
-        GeneralButton.Enabled = True
 
         Select Case ComboBox1.SelectedIndex
             Case 0
@@ -238,6 +233,8 @@ Public Class frmGenXMLvb
             Case 2
                 GetCSVInvoice()
         End Select
+        ' Generating needs the invoice's header row, so a number the database lacks leaves it off.
+        GeneralButton.Enabled = GeneralButton.Enabled AndAlso ds.Tables(0).Rows.Count > 0
 
     End Sub
 

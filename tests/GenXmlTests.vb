@@ -22,8 +22,12 @@ Public Class GenXmlTests
     <InlineData(0)>
     <InlineData(1)>
     Public Sub DatabaseSourcesFillTheThreeGrids(ByVal source As Integer)
-        ' One window: a reading from the other source first, then two invoices in a row; each reading shows its invoice alone.
+        ' One window: a reading from the other source first, then a number the database lacks, which shows nothing to generate,
+        ' then two invoices in a row; each reading shows its invoice alone.
         Using f = Read(1 - source, "04881/18")
+            Read(source, "K-0007/26", f)
+            Assert.Empty(Column(f, "DataGridView1", "csorszam"))
+            Assert.False(Ui.Ctl(Of Button)(f, "GeneralButton").Enabled)
             For Each number As String In {"04880/18", "04881/18"}
                 Read(source, number, f)
                 Assert.Equal({number}, Column(f, "DataGridView1", "csorszam"))

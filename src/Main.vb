@@ -523,7 +523,7 @@ Public Class Main
         RichTextBox2.Text = Utils.XsdXmlSchemaValidate(XMLFile_textBox.Text, Utils.XSDFilePath)
     End Sub
 
-    Private Sub Chec3rdkButton_Click(sender As Object, e As EventArgs) Handles Check3rdButton.Click
+    Private Sub Check3rdButton_Click(sender As Object, e As EventArgs) Handles Check3rdButton.Click
         RichTextBox1.Text = Utils.XsdXmlValidate(XMLFile_textBox.Text, Utils.XSDFilePath)
     End Sub
 
@@ -536,7 +536,7 @@ Public Class Main
         Utils.FileViewer(XMLFile_textBox.Text)
     End Sub
 
-    Private Sub DirectionComboBox_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles DirectionComboBox.SelectedIndexChanged
+    Private Sub DirectionComboBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles DirectionComboBox.SelectedIndexChanged
         ' This also fires when Main_Load sets the index, so the box state is right from the start.
         ' Only index 1 (received invoices) enables the supplier tax number.
         SupAdoszamTextBox.Enabled = DirectionComboBox.SelectedIndex = 1

@@ -86,7 +86,7 @@ Partial Class Main
         Me.Label8 = New System.Windows.Forms.Label()
         Me.Label10 = New System.Windows.Forms.Label()
         Me.TolDateTimePickerQtl = New System.Windows.Forms.DateTimePicker()
-        Me.IgDateTimePickerUtl = New System.Windows.Forms.DateTimePicker()
+        Me.IgDateTimePickerQtl = New System.Windows.Forms.DateTimePicker()
         Me.Label22 = New System.Windows.Forms.Label()
         Me.Label23 = New System.Windows.Forms.Label()
         Me.IndexNumericUpDown3 = New System.Windows.Forms.NumericUpDown()
@@ -748,7 +748,7 @@ Partial Class Main
         Me.TabPage_tl.Controls.Add(Me.Label8)
         Me.TabPage_tl.Controls.Add(Me.Label10)
         Me.TabPage_tl.Controls.Add(Me.TolDateTimePickerQtl)
-        Me.TabPage_tl.Controls.Add(Me.IgDateTimePickerUtl)
+        Me.TabPage_tl.Controls.Add(Me.IgDateTimePickerQtl)
         Me.TabPage_tl.Controls.Add(Me.Label22)
         Me.TabPage_tl.Controls.Add(Me.Label23)
         Me.TabPage_tl.Controls.Add(Me.IndexNumericUpDown3)
@@ -804,12 +804,12 @@ Partial Class Main
         Me.TolDateTimePickerQtl.Size = New System.Drawing.Size(130, 20)
         Me.TolDateTimePickerQtl.TabIndex = 46
         '
-        'IgDateTimePickerUtl
+        'IgDateTimePickerQtl
         '
-        Me.IgDateTimePickerUtl.Location = New System.Drawing.Point(225, 53)
-        Me.IgDateTimePickerUtl.Name = "IgDateTimePickerUtl"
-        Me.IgDateTimePickerUtl.Size = New System.Drawing.Size(130, 20)
-        Me.IgDateTimePickerUtl.TabIndex = 45
+        Me.IgDateTimePickerQtl.Location = New System.Drawing.Point(225, 53)
+        Me.IgDateTimePickerQtl.Name = "IgDateTimePickerQtl"
+        Me.IgDateTimePickerQtl.Size = New System.Drawing.Size(130, 20)
+        Me.IgDateTimePickerQtl.TabIndex = 45
         '
         'Label22
         '
@@ -1164,7 +1164,7 @@ Partial Class Main
     Friend WithEvents TabPage_tl As System.Windows.Forms.TabPage
     Private WithEvents Button13 As System.Windows.Forms.Button
     Friend WithEvents TolDateTimePickerQtl As System.Windows.Forms.DateTimePicker
-    Friend WithEvents IgDateTimePickerUtl As System.Windows.Forms.DateTimePicker
+    Friend WithEvents IgDateTimePickerQtl As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label22 As System.Windows.Forms.Label
     Friend WithEvents Label23 As System.Windows.Forms.Label
     Friend WithEvents IndexNumericUpDown3 As System.Windows.Forms.NumericUpDown

@@ -322,7 +322,7 @@ Public Class Main
         ' The picked local time in UTC, in the "s" format plus ".000Z": zero milliseconds and a Z
         ' suffix. For example, a pick at 14:30:05 in UTC+1 yields "…T13:30:05.000Z".
         Utils.SetPropertyEx(req, "insDate.dateTimeFrom", TolDateTimePickerQtl.Value.ToUniversalTime().ToString("s") + ".000Z", True)
-        Utils.SetPropertyEx(req, "insDate.dateTimeTo", IgDateTimePickerUtl.Value.ToUniversalTime().ToString("s") + ".000Z", True)
+        Utils.SetPropertyEx(req, "insDate.dateTimeTo", IgDateTimePickerQtl.Value.ToUniversalTime().ToString("s") + ".000Z", True)
         Dim XmlReq As String
         XmlReq = req.GenXML()
         Dim xd As XDocument = XDocument.Parse(XmlReq)

@@ -57,7 +57,7 @@ Public Class ManageTests
             Ui.Ctl(Of DateTimePicker)(m, "TolDateTimePickerQtl").Value = DateTime.Now.AddSeconds(-1)
             Send(m, Invoices.InvoiceFile(Invoices.NewNumber(), 1000), 0)
             Dim id As String = LastId
-            Ui.Ctl(Of DateTimePicker)(m, "IgDateTimePickerUtl").Value = DateTime.Now.AddMinutes(1)
+            Ui.Ctl(Of DateTimePicker)(m, "IgDateTimePickerQtl").Value = DateTime.Now.AddMinutes(1)
             Ui.Click(m, "Button17")
             Dim list = CType(Ui.Ctl(Of DataGridView)(m, "DataGridView1").DataSource, TransactionType())
             Assert.Contains(id, list.Select(Function(t) t.transactionId))

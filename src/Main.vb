@@ -254,7 +254,7 @@ Public Class Main
                 New CStringItem(idr.auditData.insCusUser),
                 New CStringItem(idr.auditData.insdate),
                 New CStringItem(idr.auditData.transactionId),
-                New CStringItem([System].Enum.GetName(GetType(Global.OnlineSzamla.SourceType), idr.auditData.source))
+                New CStringItem([Enum].GetName(GetType(SourceType), idr.auditData.source))
          }
                 DataGridView1.DataSource = itemlist
             End If
@@ -391,7 +391,7 @@ Public Class Main
             ' Saves what the right box holds, the success or the error XML.
             If TrackingCheckBox.Checked Then
                 Dim fwStream As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(My.Computer.FileSystem.SpecialDirectories.Temp + "\response.xml", False)
-                fwStream.WriteLine(RichTextBox2.Text.ToString)
+                fwStream.WriteLine(RichTextBox2.Text)
                 fwStream.Close()
                 attachments.Add(My.Computer.FileSystem.SpecialDirectories.Temp + "\response.xml")
             End If
@@ -401,8 +401,7 @@ Public Class Main
             ' Runs after errors too; mail goes out only if tracking is on and at least one file
             ' was written.
             If TrackingCheckBox.Checked AndAlso attachments.Count > 0 Then
-                Dim n As Integer = attachments.Count
-                MessageBox.Show(n.ToString & " csatolmány küldése")
+                MessageBox.Show(attachments.Count.ToString & " csatolmány küldése")
                 SendMail(attachments)
             End If
         End Try
@@ -410,7 +409,7 @@ Public Class Main
 
     Private Sub queryTaxPayer(ByVal taxNumber As String)
         Dim req As New SzlaQueryTaxpayer
-        req.SetTaxNumber(textBox4.Text)
+        req.SetTaxNumber(taxNumber)
         Dim XmlReq As String
         XmlReq = req.GenXML()
         Dim xd As XDocument = XDocument.Parse(XmlReq)

@@ -58,7 +58,7 @@ Public Class frmGenXMLvb
         sql = "Select id from szamla where csorszam = @csorszam"
         Dim idPrm(0) As SqlParameter
         idPrm(0) = New SqlParameter("@csorszam", SqlDbType.VarChar)
-        idPrm(0).Value = TextBox2.Text.ToString().Trim
+        idPrm(0).Value = TextBox2.Text.Trim
         m_id = cm.GetDataIntRetVal(sql, CommandType.Text, idPrm)
 
 
@@ -66,7 +66,7 @@ Public Class frmGenXMLvb
         prm(0) = New SqlParameter("@id", SqlDbType.Int)
         prm(0).Value = m_id
         prm(1) = New SqlParameter("@szamlaszam", SqlDbType.VarChar)
-        prm(1).Value = TextBox2.Text.ToString.Trim
+        prm(1).Value = TextBox2.Text.Trim
 
         ' The procedure must return three result sets in this order: header, line items and VAT
         ' summary. Every later use of Tables(0..2) depends on that order.
@@ -96,7 +96,7 @@ Public Class frmGenXMLvb
         dtSzamla = New DataTable()
         dtTetel = New DataTable()
         dtAfa = New DataTable()
-        Dim csorszam As String = TextBox2.Text.ToString().Trim
+        Dim csorszam As String = TextBox2.Text.Trim
 
         Dim sqlStr = String.Empty
 
@@ -110,7 +110,7 @@ Public Class frmGenXMLvb
         sqlStr = sqlStr & " IIF(cdeviza='Ft ','HUF',cdeviza) as currencycode, szamla.osszeg as invoicegrossamount, ROUND(narfolyam * aossz,0) AS ftafa  "
         sqlStr = sqlStr & "from szamla, sajat "
         ' FoxPro accepts square brackets as string delimiters.
-        sqlStr = sqlStr & "  where szamla.csorszam = [" & csorszam.ToString & "]"
+        sqlStr = sqlStr & "  where szamla.csorszam = [" & csorszam & "]"
 
         cmdVfp = New OdbcCommand(sqlStr, adoVFP)
 
@@ -122,7 +122,7 @@ Public Class frmGenXMLvb
         sqlStr = "select tetel.*, ROUND(afakulcs.kulcs/100,2) AS tetelkulcs "
         sqlStr = sqlStr & "FROM tetel LEFT OUTER JOIN "
         sqlStr = sqlStr & "[afakulcs] ON tetel.nafa = afakulcs.id "
-        sqlStr = sqlStr & "  where tetel.csorszam = [" & csorszam.ToString & "]"
+        sqlStr = sqlStr & "  where tetel.csorszam = [" & csorszam & "]"
 
         adpvfp.SelectCommand = New OdbcCommand(sqlStr, adoVFP)
         adpvfp.Fill(dtTetel)
@@ -131,7 +131,7 @@ Public Class frmGenXMLvb
         sqlStr = sqlStr & " ROUND(afakulcs.kulcs/100,2) AS kulcs, afakulcs.megnevezes "
         sqlStr = sqlStr & "FROM tetel LEFT OUTER JOIN "
         sqlStr = sqlStr & "[afakulcs] ON tetel.nafa = afakulcs.id "
-        sqlStr = sqlStr & "  where tetel.csorszam = [" & csorszam.ToString & "]"
+        sqlStr = sqlStr & "  where tetel.csorszam = [" & csorszam & "]"
         ' Every non-aggregated column of the SELECT has to appear in the GROUP BY.
         sqlStr = sqlStr & " GROUP BY tetel.csorszam, tetel.nafa, afakulcs. kulcs, afakulcs.megnevezes "
         adpvfp.SelectCommand = New OdbcCommand(sqlStr, adoVFP)
